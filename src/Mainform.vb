@@ -319,7 +319,7 @@ Public Class MainForm
     End Sub
 
     Private Sub OnlineDokumentationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OnlineDokumentationToolStripMenuItem.Click
-        System.Diagnostics.Process.Start("http://www.tracker-home.example/mysterytracker/")
+        OpenBrowser("http://www.tracker-home.example/mysterytracker/")
     End Sub
 
     Private Sub VersionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VersionToolStripMenuItem.Click
@@ -351,7 +351,7 @@ Public Class MainForm
         ' greater, so the up-to-date message shows.
         If curVersion > Application.ProductVersion Then
             If MsgBox(PublicStuff.rpl(My.Resources.Message1006, curVersion, "", "", "", ""), vbInformation + vbYesNo) = MsgBoxResult.Yes Then
-                System.Diagnostics.Process.Start("http://www.tracker-home.example/mysterytracker/" & curInstaller)
+                OpenBrowser("http://www.tracker-home.example/mysterytracker/" & curInstaller)
             End If
         Else
             MsgBox(My.Resources.Message1007, vbInformation)
@@ -360,7 +360,7 @@ Public Class MainForm
 
     Private Sub DataGridView_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.DoubleClick
         'Start the GC page for the selected row
-        Process.Start("http://coord.info/" + DataGridView1.SelectedRows(0).Cells("GCName").Value)
+        OpenBrowser("http://coord.info/" + DataGridView1.SelectedRows(0).Cells("GCName").Value)
     End Sub
 
     Private Sub ContextMenuStrip1_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles ContextMenuStrip1.ItemClicked
@@ -965,7 +965,7 @@ Public Class MainForm
         data = ""
         Try
             'REQUEST + RESPONSE
-            response = WebRequest.Create(New Uri("http://www.tracker-home.example/mysterytracker/currentversion.dat")).GetResponse()
+            response = WebRequest.Create(New Uri(ServerUrl("http://www.tracker-home.example/mysterytracker/currentversion.dat"))).GetResponse()
             answerstream = response.GetResponseStream()
             reader = New IO.StreamReader(answerstream)
             data = reader.ReadToEnd

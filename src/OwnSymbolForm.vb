@@ -24,6 +24,6 @@ Public Class OwnSymbolForm
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         ' Keep this address equal to the LinkLabel text, which shows it.
-        Process.Start("http://garminoregon.wikispaces.com/Custom+Symbols")
+        OpenBrowser("http://garminoregon.wikispaces.com/Custom+Symbols")
     End Sub
 End Class

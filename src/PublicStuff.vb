@@ -20,6 +20,18 @@ Public Module PublicStuff
     End Function
 
     ''' <summary>
+    ''' Opens url in the browser. Mono's Process.Start of a web address fails on Linux, so there
+    ''' xdg-open is started with it.
+    ''' </summary>
+    Public Sub OpenBrowser(ByVal url As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", url)
+        Else
+            Process.Start(url)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' GET of url; returns the body of the reply, or "" when the request fails.
     ''' </summary>
     Public Function getHTTP(ByVal url As String, ByVal json As Boolean, ByVal cookie As String, ByVal token As String) As String

@@ -24,9 +24,10 @@ Friend Module WebService
 
         ' referenceCodes goes into the query unencoded, so the caller must pass it URL-ready.
         Dim result As String = getHTTP("https://api.groundspeak.com/v1/geocaches?referenceCodes=" & referenceCodes & "&lite=true&fields=" & queryFields, True, "", curToken)
-        ' Returns Nothing on an empty reply, so callers must check before use.
+        ' Returns Nothing on an empty reply, so callers must check before use. A null value (no found
+        ' date, for example) leaves the property at its default.
         If result = "" Then Return Nothing
-        ret = JsonConvert.DeserializeObject(Of WS_Geocache())(result)
+        ret = JsonConvert.DeserializeObject(Of WS_Geocache())(result, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
         Return ret
     End Function
 
