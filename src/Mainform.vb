@@ -363,6 +363,11 @@ Public Class MainForm
         OpenBrowser("http://coord.info/" + DataGridView1.SelectedRows(0).Cells("GCName").Value)
     End Sub
 
+    Private Sub DataGridView1_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDown
+        ' Mono's DataGridView doesn't open the symbol column's context menu itself.
+        If e.Button = MouseButtons.Right And e.ColumnIndex = 2 And e.RowIndex >= 0 And Type.GetType("Mono.Runtime") IsNot Nothing Then ContextMenuStrip1.Show(Cursor.Position)
+    End Sub
+
     Private Sub ContextMenuStrip1_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles ContextMenuStrip1.ItemClicked
         Dim i As Integer = 0
         Dim row As DataGridViewRow
