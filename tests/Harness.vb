@@ -70,33 +70,18 @@ Public Class App
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
     Public ReadOnly Form As MainForm
     Private ReadOnly closed As New ManualResetEventSlim
-    ''' <summary>
-    ''' One UI thread runs the program's starts one after the other, as Mono's X11 driver keeps
-    ''' state per thread.
-    ''' </summary>
-    Private Shared ReadOnly starts As New Concurrent.BlockingCollection(Of Action)
-    Private Shared ui As Thread
 
     ''' <summary>
     ''' Settings start empty; pass "section\key=value" for those a user left from an earlier run.
     ''' </summary>
     Public Sub New(ParamArray settings() As String)
         SetUp(settings)
-        If ui Is Nothing Then
-            ui = New Thread(Sub()
-                                For Each startProgram As Action In starts.GetConsumingEnumerable()
-                                    startProgram()
-                                Next
-                            End Sub) With {.IsBackground = True}
-            ui.SetApartmentState(ApartmentState.STA)
-            ui.Start()
-        End If
-        starts.Add(Sub()
-                       Dim program As New Global.PelveNex.My.MyApplication()
-                       AddHandler program.UnhandledException, Sub(s, e) Console.WriteLine("UNHANDLED " & e.Exception.ToString)
-                       program.Run(New String() {})
-                       closed.Set()
-                   End Sub)
+        Dim ui As New Thread(Sub()
+                                 Call New Global.PelveNex.My.MyApplication().Run(New String() {})
+                                 closed.Set()
+                             End Sub) With {.IsBackground = True}
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
         Form = Wait(Function() Forms().OfType(Of MainForm).FirstOrDefault(Function(f) f.Visible))
         Run(Sub() Application.DoEvents())
     End Sub
@@ -275,14 +260,15 @@ Public Class App
     End Function
 
     ''' <summary>
-    ''' Closes the window, again while a close that came too early leaves the application running.
+    ''' Closes the window, again while a close that came too early leaves it open. Once it is gone, a
+    ''' start that doesn't return under Mono is left to its own thread.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         For i As Integer = 1 To 30
             If Not Form.IsDisposed Then Form.BeginInvoke(Sub() Form.Close())
-            If closed.Wait(1000) Then Return
+            If closed.Wait(1000) OrElse Form.IsDisposed Then Return
         Next
-        Throw New TimeoutException("the window did not close")
+        Throw New TimeoutException("the window did not close; open: " & String.Join(" / ", Forms().Select(Function(f) f.GetType.Name & ":" & f.Visible & ":" & f.Text)))
     End Sub
 End Class
 
