@@ -347,9 +347,10 @@ Public Class MainForm
         Dim curVersion As String = ""
 
         CheckOnlineVersion(curVersion, curInstaller)
-        ' Versions are compared as text. An empty curVersion after a failed check is never
-        ' greater, so the up-to-date message shows.
-        If curVersion > Application.ProductVersion Then
+        ' Versions are compared by number, so 1.10 is newer than 1.9. An empty curVersion after a
+        ' failed check doesn't parse, so the up-to-date message shows.
+        Dim online As Version = Nothing
+        If Version.TryParse(curVersion, online) AndAlso online > New Version(Application.ProductVersion) Then
             If MsgBox(PublicStuff.rpl(My.Resources.Message1006, curVersion, "", "", "", ""), vbInformation + vbYesNo) = MsgBoxResult.Yes Then
                 OpenBrowser("http://www.tracker-home.example/mysterytracker/" & curInstaller)
             End If
@@ -542,7 +543,7 @@ Public Class MainForm
                     output.WriteLine("    <sym>Navaid, " & colorConst(intval) & "</sym>")
                 Else
                     'Own color -> Own symbol -> name of symbol
-                    output.WriteLine("    <sym>" & symbolName & "</sym>")
+                    output.WriteLine("    <sym>" & EncodeXML(symbolName) & "</sym>")
                 End If
                 output.WriteLine("  </wpt>")
             Next
@@ -568,9 +569,9 @@ Public Class MainForm
         Dim cachelist As Collection = New Collection
         Dim lastdummy(4) As String
 
-        'Unzip (if non GPX file)
+        'Unzip (if non GPX file) on the UI thread, which owns the status label and the message box
         If zipfile <> "" Then
-            UnzipGPXFile(zipfile)
+            Me.Invoke(New MethodInvoker(Sub() UnzipGPXFile(zipfile)))
         End If
         cancelFlag = False
         bounceData.GUIEnabled = False
@@ -642,6 +643,7 @@ Public Class MainForm
         Catch ex As Exception
             ' Parsing stops at the first error. Caches collected up to that point are still
             ' processed below.
+            reader.Close()
             MsgBox(PublicStuff.rpl(My.Resources.Message1035, ex.Message, "", "", "", ""), MsgBoxStyle.Exclamation)
         End Try
         'Start processing
@@ -701,11 +703,12 @@ Public Class MainForm
                     cache.notes = laststep.notes
                     cache.solved = laststep.solved
                     ' The web request is skipped only when both coordinates equal the stored ones,
-                    ' so a cache whose listed coordinates changed is queried again. Notes and
-                    ' solved state come from the state file either way.
+                    ' so a cache whose listed coordinates changed is queried again. Notes come from
+                    ' the state file either way, the solved state only when the request is skipped.
                     quit = (cache.lat = laststep.lat) And (cache.lon = laststep.lon)
                 End If
                 If quit = False Then
+                    cache.solved = False
                     If cache.url = "" Then
                         'Classic cache -> default URL
                         cache.url = "http://coord.info/" & cache.id
@@ -775,7 +778,8 @@ Public Class MainForm
         items = WebService.GetGeocacheLiveData(list, useCookie)
         ' Nothing means the request gave no result. On Cancel the batch is dropped without being
         ' written to the state file, so those caches are queried again next run. On OK the batch
-        ' stays in the list and goes out again with the next added cache or with the final flush.
+        ' stays in the list and goes out again with the next added cache; after the final flush
+        ' nothing follows, so it is dropped as on Cancel and not sent with the next run's caches.
         If items Is Nothing Then
             'Check for timeout, web error, user cancel
             If MsgBox(PublicStuff.rpl(My.Resources.Message1023, cachelist(0).id, "", "", "", ""), MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
@@ -784,6 +788,7 @@ Public Class MainForm
                 Exit Sub
             Else
                 'user wants to continue
+                If addCache Is Nothing Then cachelist.Clear()
             End If
         Else
             'Process all caches

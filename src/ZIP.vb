@@ -28,7 +28,6 @@ Module ZIP
                         Directory.CreateDirectory(extractDir & "\" & file.Name)
                     End If
                 ElseIf IsInsideFolder(extractDir, extractDir & "\" & file.Name) Then
-                    rv.Add(file.Name, Nothing, Nothing, Nothing)
                     If Not Directory.Exists(extractDir & "\" & Path.GetDirectoryName(file.Name)) Then
                         Directory.CreateDirectory(extractDir & "\" & Path.GetDirectoryName(file.Name))
                     End If
@@ -43,6 +42,8 @@ Module ZIP
                     End While
 
                     ostream.Close()
+                    ' Named only once written whole, so a broken archive names no part-written file.
+                    rv.Add(file.Name, Nothing, Nothing, Nothing)
                 End If
 
                 ' A failure moving to the next entry ends the loop, keeping the files already

@@ -50,18 +50,28 @@ Public Class JobTests
     <Fact>
     Public Sub Job03_LoadZipTakesTheGpxOfItsName()
         Dim zip As String = Path.Combine(Server.Work, "Meine Abfrage.zip")
-        Dim other As String = Path.Combine(Server.Work, "Andere.zip")
         Using archive = ZipFile.Open(zip, ZipArchiveMode.Create)
             archive.CreateEntryFromFile(Gpx.Write("MeineAbfrage", Caches), "MeineAbfrage.gpx")
         End Using
-        Using archive = ZipFile.Open(other, ZipArchiveMode.Create)
+        Using archive = ZipFile.Open(Path.Combine(Server.Work, "Andere.zip"), ZipArchiveMode.Create)
             archive.CreateEntryFromFile(Gpx.Write("Fremd", Caches), "Fremd.gpx")
         End Using
+        ' A download cut off halfway holds only part of its GPX.
+        Using archive = ZipFile.Open(Path.Combine(Server.Work, "Abgebrochen.zip"), ZipArchiveMode.Create)
+            archive.CreateEntryFromFile(Gpx.Write("Abgebrochen", Enumerable.Range(2000, 500).Select(Function(i) "GC" & i & "|Unknown Cache|48|9|Rätsel " & i).ToArray()), "Abgebrochen.gpx")
+        End Using
+        Dim bytes() As Byte = IO.File.ReadAllBytes(Path.Combine(Server.Work, "Abgebrochen.zip"))
+        IO.File.WriteAllBytes(Path.Combine(Server.Work, "Abgebrochen.zip"), bytes.Take(bytes.Length \ 2).ToArray())
         Using app As New App(App.SignedIn())
-            app.Click(app.Form.LoadGPXFileToolStripMenuItem)
-            app.ChooseFile(other)
-            app.Answer(rpl(Res.Message1036, "Andere.zip", "Andere.gpx", "", "", ""))
+            For Each name In {"Andere", "Abgebrochen"}
+                app.Click(app.Form.LoadGPXFileToolStripMenuItem)
+                app.ChooseFile(Path.Combine(Server.Work, name & ".zip"))
+                app.Answer(rpl(Res.Message1036, name & ".zip", name & ".gpx", "", "", ""))
+            Next
+            Dim offThread As Boolean = False
+            AddHandler app.Form.ToolStripStatusLabel4.TextChanged, Sub() offThread = offThread Or app.Form.InvokeRequired
             app.Load(zip)
+            Assert.False(offThread)
             Assert.Equal({Solved}, app.Rows())
             Assert.Equal(zip, GetSetting("MysterTracker", "Settings", "ZIPFile"))
             Assert.True(File.Exists(StateFile("MeineAbfrage")))

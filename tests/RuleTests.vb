@@ -92,21 +92,28 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub Batches_FailedRequestCancelledDropsTheBatchAndStops()
+    Public Sub Batches_FailedRequestDroppedOnCancelAndOnOkAtTheEnd()
         Using app As New App(App.SignedIn())
             Environment.SetEnvironmentVariable("PELVENEX_SERVER", "http://127.0.0.1:9")
             Try
-                Dim before = app.Worker()
-                app.Click(app.Form.LoadGPXFileToolStripMenuItem)
-                app.ChooseFile(Gpx.Write("failed", JobTests.Caches))
-                app.Answer(rpl(Res.Message1023, "GC100A", "", "", "", ""), DialogResult.Cancel)
-                app.WaitDone(before)
+                For Each answer In {DialogResult.Cancel, DialogResult.OK}
+                    Dim before = app.Worker()
+                    app.Click(app.Form.LoadGPXFileToolStripMenuItem)
+                    app.ChooseFile(Gpx.Write("failed", JobTests.Caches))
+                    app.Answer(rpl(Res.Message1023, "GC100A", "", "", "", ""), answer)
+                    app.WaitDone(before)
+                    Assert.Equal(If(answer = DialogResult.Cancel, Res.Message1026, Res.Message1013), app.Form.ToolStripStatusLabel4.Text)
+                    Assert.Empty(app.Rows())
+                    Assert.Empty(IO.File.ReadAllText(StateFile("failed")))
+                Next
             Finally
                 Environment.SetEnvironmentVariable("PELVENEX_SERVER", Server.Address)
             End Try
-            Assert.Equal(Res.Message1026, app.Form.ToolStripStatusLabel4.Text)
+            ' The batch given up with OK is not sent with the caches of the next file.
+            Dim from As Integer = Server.Requests.Count
+            app.Load(Gpx.Write("next", JobTests.Caches(6)))
+            Assert.Equal({"GC100G"}, Server.Queried(from))
             Assert.Empty(app.Rows())
-            Assert.Empty(IO.File.ReadAllText(StateFile("failed")))
         End Using
     End Sub
 
