@@ -82,7 +82,7 @@ Public Class App
                              End Sub) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        Form = Wait(Function() Forms().OfType(Of MainForm).FirstOrDefault(Function(f) f.Visible))
+        Form = Wait(Function() Forms().OfType(Of MainForm).FirstOrDefault(Function(f) Ready(f)))
         Run(Sub() Application.DoEvents())
     End Sub
 
@@ -140,6 +140,14 @@ Public Class App
         End Try
     End Function
 
+    ''' <summary>
+    ''' Mono shows a window as visible before its handle and Load; Invoke runs on the caller's
+    ''' thread until the handle is made, and on the window's thread after Load once it is.
+    ''' </summary>
+    Public Shared Function Ready(ByVal f As Form) As Boolean
+        Return f.Visible AndAlso f.InvokeRequired
+    End Function
+
     Public Shared Function Wait(Of T)(ByVal found As Func(Of T), Optional ByVal seconds As Integer = 30) As T
         Dim until As Date = Now.AddSeconds(seconds)
         Do
@@ -166,7 +174,7 @@ Public Class App
     End Sub
 
     Public Function Dialog(Of T As Form)() As T
-        Return Wait(Function() Forms().OfType(Of T).FirstOrDefault(Function(f) f.Visible))
+        Return Wait(Function() Forms().OfType(Of T).FirstOrDefault(Function(f) Ready(f)))
     End Function
 
     ''' <summary>
@@ -177,7 +185,7 @@ Public Class App
         Dim box As Form
         Try
             box = Wait(Function() Forms().FirstOrDefault(Function(f)
-                                                             If f.GetType.Name <> "MessageBoxForm" OrElse Not f.Visible Then Return False
+                                                             If f.GetType.Name <> "MessageBoxForm" OrElse Not Ready(f) Then Return False
                                                              message = f.GetType.GetField("msgbox_text", Flags).GetValue(f)
                                                              Return message.Contains(text)
                                                          End Function))
@@ -193,7 +201,7 @@ Public Class App
     ''' Answers the open or save dialog with a file name.
     ''' </summary>
     Public Sub ChooseFile(ByVal fileName As String)
-        Dim dlg As Form = Wait(Function() Forms().FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible))
+        Dim dlg As Form = Wait(Function() Forms().FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso Ready(f)))
         Dim owner As Object = dlg.GetType.GetField("owner", Flags).GetValue(dlg)
         Dim combo As ComboBox = GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(owner)
         Dim button As Button = GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(owner)
