@@ -25,7 +25,8 @@ Public Class JobTests
             Assert.True(f.ProcessMysteryCachesToolStripMenuItem.Checked And f.ProcessMultiCachesToolStripMenuItem.Checked And Not f.ProcessWherigoCachesToolStripMenuItem.Checked)
             Assert.False(f.UseLastFileToolStripMenuItem.Checked)
             Assert.True(f.LoginToolStripMenuItem2.Checked And Not f.LoginToolStripMenuItem1.Checked)
-            Assert.Equal(New Size(900, 600), app.Run(Function() f.Size))
+            ' The X server reports each of Load's two resizes later; the size settles with the last.
+            App.Wait(Function() app.Run(Function() f.Size) = New Size(900, 600), 5)
             Assert.Equal(9, f.ContextMenuStrip1.Items.Count)
         End Using
     End Sub
