@@ -7,7 +7,7 @@ Public Class KeywordForm
     Public keyWords() As String
     Private curIndex As Integer
 
-    Private Sub OwnSymbolForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub KeywordForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ComboBox1.Items.Clear()
         For Each name As String In colorConst
             ComboBox1.Items.Add(name)
