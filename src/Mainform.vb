@@ -554,20 +554,20 @@ Public Class MainForm
     End Sub
 
     Private Sub ProcessGPX()
-        Dim previousCaches As New Collection
+        Dim gpxCaches As New Collection
         Dim cache As cacheClass
-        Dim laststep As cacheClass
+        Dim lastcache As cacheClass
         Dim reader As System.Xml.XmlReader
         Dim readerSettings As System.Xml.XmlReaderSettings
         Dim conti As Integer
         Dim handleWPT As Boolean
         Dim bounceData As New UpdateStatusEventArgs
-        Dim quit As Boolean
+        Dim unchanged As Boolean
         Dim lastfile As String
         Dim lastreader As IO.StreamReader
         Dim lastwriter As IO.TextWriter
         Dim cachelist As Collection = New Collection
-        Dim lastdummy(4) As String
+        Dim lastfields(4) As String
 
         'Unzip (if non GPX file) on the UI thread, which owns the status label and the message box
         If zipfile <> "" Then
@@ -632,7 +632,7 @@ Public Class MainForm
                     ' the id, so a repeated id throws and the first occurrence stays.
                     If Mid(cache.id, 1, 2) = "GC" Then
                         Try
-                            previousCaches.Add(cache, cache.id)
+                            gpxCaches.Add(cache, cache.id)
                         Catch ex As Exception
                             'Cache Already added
                         End Try
@@ -647,8 +647,8 @@ Public Class MainForm
             MsgBox(PublicStuff.rpl(My.Resources.Message1035, ex.Message, "", "", "", ""), MsgBoxStyle.Exclamation)
         End Try
         'Start processing
-        bounceData.boxText1 = Trim(Str(previousCaches.Count)) & " " & My.Resources.Message1021
-        bounceData.progressMax = previousCaches.Count
+        bounceData.boxText1 = Trim(Str(gpxCaches.Count)) & " " & My.Resources.Message1021
+        bounceData.progressMax = gpxCaches.Count
         UpdateStatus(Me, bounceData)
         'LAST DATA
         lastfile = System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\PelveNex_" & System.IO.Path.GetFileNameWithoutExtension(gpxFile) & ".txt"
@@ -656,32 +656,32 @@ Public Class MainForm
             'Read all data in dictionary
             lastreader = New StreamReader(lastfile)
             Do While lastreader.EndOfStream = False
-                lastdummy = Split(lastreader.ReadLine(), Chr(1))
+                lastfields = Split(lastreader.ReadLine(), Chr(1))
                 ' Lines with fewer than five fields are skipped.
-                If UBound(lastdummy) >= 4 Then
-                    laststep = New cacheClass
-                    laststep.id = lastdummy(0)
-                    laststep.lat = lastdummy(1)
-                    laststep.lon = lastdummy(2)
+                If UBound(lastfields) >= 4 Then
+                    lastcache = New cacheClass
+                    lastcache.id = lastfields(0)
+                    lastcache.lat = lastfields(1)
+                    lastcache.lon = lastfields(2)
                     ' "1" marks solved; anything else reads as not solved.
-                    laststep.solved = (lastdummy(3) = "1")
-                    laststep.notes = lastdummy(4)
-                    cachelist.Add(laststep, laststep.id)
+                    lastcache.solved = (lastfields(3) = "1")
+                    lastcache.notes = lastfields(4)
+                    cachelist.Add(lastcache, lastcache.id)
                 End If
             Loop
             lastreader.Close()
         End If
         'NEW DATA
         lastwriter = New StreamWriter(lastfile, False)
-        ReDim lastdummy(4)
-        For conti = 1 To previousCaches.Count
-            cache = previousCaches.Item(conti)
+        ReDim lastfields(4)
+        For conti = 1 To gpxCaches.Count
+            cache = gpxCaches.Item(conti)
             bounceData.progressCur = conti
             bounceData.boxText3 = Trim(Str(conti)) & " - " & cache.id
             bounceData.addCache = Nothing
             UpdateStatus(Me, bounceData)
             'Check if reload is needed
-            quit = False
+            unchanged = False
             'Check search for mystery (unknown) cache, multi and letterbox and wherigo
             If cache.type <> "Geocache|Unknown Cache" And _
                     cache.type <> "Geocache|Multi-cache" And _
@@ -699,15 +699,15 @@ Public Class MainForm
             Else
                 'Find current cache in the last data
                 If cachelist.Contains(cache.id) Then
-                    laststep = cachelist.Item(cache.id)
-                    cache.notes = laststep.notes
-                    cache.solved = laststep.solved
+                    lastcache = cachelist.Item(cache.id)
+                    cache.notes = lastcache.notes
+                    cache.solved = lastcache.solved
                     ' The web request is skipped only when both coordinates equal the stored ones,
                     ' so a cache whose listed coordinates changed is queried again. Notes come from
                     ' the state file either way, the solved state only when the request is skipped.
-                    quit = (cache.lat = laststep.lat) And (cache.lon = laststep.lon)
+                    unchanged = (cache.lat = lastcache.lat) And (cache.lon = lastcache.lon)
                 End If
-                If quit = False Then
+                If unchanged = False Then
                     cache.solved = False
                     If cache.url = "" Then
                         'Classic cache -> default URL
@@ -717,19 +717,19 @@ Public Class MainForm
                     AddToCheckList(cache, bounceData, lastwriter)
                 End If
                 ' A skipped cache is written again so the state file keeps its entry.
-                If quit Then
+                If unchanged Then
                     'Go into /dev/null mode, but copy previous data into writefile
                     If cache.solved Then
                         'Add solved to output window
                         bounceData.addCache = cache
                         UpdateStatus(Me, bounceData)
                     End If
-                    lastdummy(0) = cache.id
-                    lastdummy(1) = cache.lat
-                    lastdummy(2) = cache.lon
-                    lastdummy(3) = IIf(cache.solved, "1", "0")
-                    lastdummy(4) = cache.notes
-                    lastwriter.WriteLine(Join(lastdummy, Chr(1)))
+                    lastfields(0) = cache.id
+                    lastfields(1) = cache.lat
+                    lastfields(2) = cache.lon
+                    lastfields(3) = IIf(cache.solved, "1", "0")
+                    lastfields(4) = cache.notes
+                    lastwriter.WriteLine(Join(lastfields, Chr(1)))
 
                 End If
                 If cancelFlag Then Exit For 'Cancel button pressed, this doesn't really work now
@@ -754,7 +754,7 @@ Public Class MainForm
         Dim item As cacheClass
         Dim list As String
         Dim ourcache As cacheClass
-        Dim lastdummy(4) As String
+        Dim lastfields(4) As String
         Dim items() As WS_Geocache
 
         'Check if caches are given
@@ -810,12 +810,12 @@ Public Class MainForm
                 ' Every cache the service returned is written, solved or not, so the next run can
                 ' skip it while its coordinates stay the same. The fields are joined with Chr(1):
                 ' id, lat, lon, "1" or "0" for solved, and notes.
-                lastdummy(0) = ourcache.id
-                lastdummy(1) = ourcache.lat
-                lastdummy(2) = ourcache.lon
-                lastdummy(3) = IIf(ourcache.solved, "1", "0")
-                lastdummy(4) = ourcache.notes
-                lastwriter.WriteLine(Join(lastdummy, Chr(1)))
+                lastfields(0) = ourcache.id
+                lastfields(1) = ourcache.lat
+                lastfields(2) = ourcache.lon
+                lastfields(3) = IIf(ourcache.solved, "1", "0")
+                lastfields(4) = ourcache.notes
+                lastwriter.WriteLine(Join(lastfields, Chr(1)))
             Next
             cachelist.Clear()
         End If
