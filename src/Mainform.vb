@@ -153,7 +153,7 @@ Public Class MainForm
     Private Sub LoadGPXToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadGPXFileToolStripMenuItem.Click
         Dim dlg As New OpenFileDialog
         Dim unzip As String
-        Dim zipsave As String
+        Dim chosen As String
 
         'Configure dialog
         dlg.Filter = My.Resources.FileMask
@@ -174,18 +174,18 @@ Public Class MainForm
         End If
         'Open file selection
         If dlg.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
-            zipsave = dlg.FileName
-            If LCase(System.IO.Path.GetExtension(zipsave)) = ".zip" Then
-                unzip = UnzipGPXFile(zipsave)
+            chosen = dlg.FileName
+            If LCase(System.IO.Path.GetExtension(chosen)) = ".zip" Then
+                unzip = UnzipGPXFile(chosen)
                 ' UnzipGPXFile has already shown the message, and the previous selection stays.
                 If unzip = "" Then
                     Exit Sub
                 End If
-                zipfile = zipsave
+                zipfile = chosen
                 gpxFile = unzip
             Else
                 zipfile = ""
-                gpxFile = zipsave
+                gpxFile = chosen
             End If
             'Save file into settings (if not zip)
             SaveGPXFilename()
@@ -359,7 +359,7 @@ Public Class MainForm
         End If
     End Sub
 
-    Private Sub DataGridView_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.DoubleClick
+    Private Sub DataGridView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.DoubleClick
         'Start the GC page for the selected row
         OpenBrowser("http://coord.info/" + DataGridView1.SelectedRows(0).Cells("GCName").Value)
     End Sub
