@@ -248,7 +248,6 @@ Public Class MainForm
             dia.ShowDialog()
             ' Cancel or an empty name leaves the symbol and the menu checks unchanged.
             If dia.DialogResult = Windows.Forms.DialogResult.Cancel Or dia.symName = "" Then Exit Sub
-            EigenesSymbolToolStripMenuItem.Text = ""
             SaveSetting("MysterTracker", "Settings", "SymName", dia.symName)
             symbolName = dia.symName
             EigenesSymbolToolStripMenuItem.Text = "Eigenes: """ & dia.symName & """"
@@ -330,8 +329,7 @@ Public Class MainForm
         live = WebService.GetUserLiveData(useCookie)
         ' Val parses the remaining seconds; 3600 shows a refresh time one hour from now.
         If Val(live.geocacheLimits.liteCallsSecondsToLive) > 0 Then
-            nexttime = Now
-            nexttime = nexttime.AddSeconds(Val(live.geocacheLimits.liteCallsSecondsToLive))
+            nexttime = Now.AddSeconds(Val(live.geocacheLimits.liteCallsSecondsToLive))
             nextupdate = "Refresh at " & nexttime.ToString
         End If
         MsgBox(Application.ProductName & " - " & Application.ProductVersion & vbCrLf & _

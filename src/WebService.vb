@@ -7,7 +7,6 @@ Friend Module WebService
     Public Function GetGeocacheLiveData(referenceCodes As String, useCookie As String) As WS_Geocache()
         Dim queryFields As String = "referenceCode,userData,postedCoordinates"
         Dim x As Integer
-        Dim ret As WS_Geocache()
 
         ' The token is fetched only while empty and then reused by both calls. An empty reply
         ' leaves it empty, so the next call retries.
@@ -27,14 +26,12 @@ Friend Module WebService
         ' Returns Nothing on an empty reply, so callers must check before use. A null value (no found
         ' date, for example) leaves the property at its default.
         If result = "" Then Return Nothing
-        ret = JsonConvert.DeserializeObject(Of WS_Geocache())(result, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
-        Return ret
+        Return JsonConvert.DeserializeObject(Of WS_Geocache())(result, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
     End Function
 
     Public Function GetUserLiveData(useCookie As String) As WS_GeocacheUser
         Dim queryFields As String = "username,avatarUrl,geocacheLimits[liteCallsRemaining,liteCallsSecondsToLive]"
         Dim x As Integer
-        Dim ret As WS_GeocacheUser
 
         If curToken = "" Then
             curToken = getHTTP("https://www.geocaching.com/account/oauth/token", True, useCookie, "")
@@ -47,8 +44,7 @@ Friend Module WebService
 
         Dim result As String = getHTTP("https://api.groundspeak.com/v1/users/me?fields=" & queryFields, True, "", curToken)
         If result = "" Then Return Nothing
-        ret = JsonConvert.DeserializeObject(Of WS_GeocacheUser)(result)
-        Return ret
+        Return JsonConvert.DeserializeObject(Of WS_GeocacheUser)(result)
     End Function
 
 End Module
