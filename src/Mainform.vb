@@ -536,7 +536,7 @@ Public Class MainForm
                 intval = getSymbolIDByCache(cache.id, cache.notes)
                 ' Ids 0 to 7 map to colorConst, so 5 gives "Navaid, Red". Id 8 uses the custom
                 ' symbol name.
-                If intval <= 7 Then
+                If intval <= UBound(colorConst) Then
                     'Standard color -> standard Garmin symbol
                     output.WriteLine("    <sym>Navaid, " & colorConst(intval) & "</sym>")
                 Else
