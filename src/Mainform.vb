@@ -794,13 +794,13 @@ Public Class MainForm
                 'Find matching cache in list
                 ourcache = cachelist.Find(Function(p) p.id = w.referenceCode)
                 'Check for correction information
-                If w.userdata.correctedCoordinates IsNot Nothing Then
+                If w.userData.correctedCoordinates IsNot Nothing Then
                     ' A found date before the year 2000 counts as not found. Only caches with
                     ' corrected coordinates that are not found are marked solved and shown.
-                    If w.userdata.foundDate.Year < 2000 Then
+                    If w.userData.foundDate.Year < 2000 Then
                         'Solved Cache
                         ourcache.solved = True
-                        ourcache.notes = w.userdata.note
+                        ourcache.notes = w.userData.note
                         statusData.addCache = ourcache
                         UpdateStatus(Me, statusData)
                     End If

@@ -61,9 +61,6 @@ Public Class WS_GeocacheUserData
 End Class
 Public Class WS_Geocache
     Public Property referenceCode As String
-    ''' <summary>
-    ''' Json.NET matches the JSON name userData to this property case-insensitively.
-    ''' </summary>
-    Public Property userdata As WS_GeocacheUserData
+    Public Property userData As WS_GeocacheUserData
     Public Property postedCoordinates As WS_GeocacheCoordinates
 End Class
