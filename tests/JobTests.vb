@@ -14,7 +14,7 @@ Public Class JobTests
     Public Const Solved As String = "GC100A|Geocache|Unknown Cache|Baumrätsel|N48° 30.000|E9° 15.000|Final am Baum [baum]"
 
     <Fact>
-    Public Sub Job01_StartRestoresTheLastSettings()
+    Public Sub StartRestoresTheLastSettings()
         Using app As New App("Settings\SymbolColor=2", "Settings\SymName=Flagge", "Settings\ProcessMulti=1", "Settings\UseLastFile=0", "Settings\LoginWWW=2", "Settings\Width=900", "Settings\Height=600")
             Dim f As MainForm = app.Form
             Assert.Equal({"Datei", "Einstellungen", "Hilfe"}, app.Run(Function() f.MenuStrip1.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray()))
@@ -32,8 +32,8 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job02_LoadGpxSignsInAndListsTheSolvedCaches()
-        Dim file As String = Gpx.Write("job02", Caches)
+    Public Sub LoadGpxSignsInAndListsTheSolvedCaches()
+        Dim file As String = Gpx.Write("loadgpx", Caches)
         Using app As New App()
             Dim before = app.Worker()
             app.Click(app.Form.LoadGPXFileToolStripMenuItem)
@@ -49,7 +49,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job03_LoadZipTakesTheGpxOfItsName()
+    Public Sub LoadZipTakesTheGpxOfItsName()
         Dim zip As String = Path.Combine(Server.Work, "Meine Abfrage.zip")
         Using archive = ZipFile.Open(zip, ZipArchiveMode.Create)
             archive.CreateEntryFromFile(Gpx.Write("MeineAbfrage", Caches), "MeineAbfrage.gpx")
@@ -80,19 +80,19 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job04_FileArgumentStartsProcessing()
-        Dim file As String = Gpx.Write("job04", Caches)
+    Public Sub FileArgumentStartsProcessing()
+        Dim file As String = Gpx.Write("argument", Caches)
         App.SetUp(App.SignedIn())
         Using program As Process = App.Start("""" & file & """")
-            Dim text As String = App.Wait(Function() If(IO.File.Exists(StateFile("job04")) AndAlso IO.File.ReadAllText(StateFile("job04")).Contains("GC100B"), IO.File.ReadAllText(StateFile("job04")), Nothing))
+            Dim text As String = App.Wait(Function() If(IO.File.Exists(StateFile("argument")) AndAlso IO.File.ReadAllText(StateFile("argument")).Contains("GC100B"), IO.File.ReadAllText(StateFile("argument")), Nothing))
             program.Kill()
             Assert.Contains(StateLine("GC100A", "48.5", "9.25", "1", "Final am Baum [baum]"), text)
         End Using
     End Sub
 
     <Fact>
-    Public Sub Job05_GgzArgumentSavesTheWaypointsAndCloses()
-        Dim file As String = Gpx.Write("job05", Caches)
+    Public Sub GgzArgumentSavesTheWaypointsAndCloses()
+        Dim file As String = Gpx.Write("ggz", Caches)
         App.SetUp(App.SignedIn())
         Using program As Process = App.Start("/GGZ """ & file & """")
             App.PressReturn("Save As")
@@ -100,21 +100,21 @@ Public Class JobTests
             Assert.True(program.WaitForExit(30000))
         End Using
         Dim saved As String = GetSetting("MysterTracker", "GGZ", "LastWaypointFile")
-        Assert.EndsWith("job05_Solved_" & Format(Date.Today, "dd-MMM-yy") & ".gpx", saved)
+        Assert.EndsWith("ggz_Solved_" & Format(Date.Today, "dd-MMM-yy") & ".gpx", saved)
         Assert.Contains("<link href=""http://coord.info/GC100A""/>", IO.File.ReadAllText(saved))
         IO.File.Delete(saved)
     End Sub
 
     <Fact>
-    Public Sub Job06_StateFileSkipsUnchangedCaches()
-        Dim file As String = Gpx.Write("job06", Caches)
-        IO.File.WriteAllLines(StateFile("job06"), {StateLine("GC100G", "49.1", "9.8", "1", "aus Datei"), StateLine("GC100B", "48.6", "9.3", "0", "")})
+    Public Sub StateFileSkipsUnchangedCaches()
+        Dim file As String = Gpx.Write("unchanged", Caches)
+        IO.File.WriteAllLines(StateFile("unchanged"), {StateLine("GC100G", "49.1", "9.8", "1", "aus Datei"), StateLine("GC100B", "48.6", "9.3", "0", "")})
         Using app As New App(App.SignedIn())
             Dim from As Integer = Server.Requests.Count
             app.Load(file)
             Assert.Equal({"GC100G", "GC100A"}, app.Ids())
             Assert.Equal({"GC100A"}, Server.Queried(from))
-            Assert.Equal({StateLine("GC100B", "48.6", "9.3", "0", ""), StateLine("GC100G", "49.1", "9.8", "1", "aus Datei"), StateLine("GC100A", "48.5", "9.25", "1", "Final am Baum [baum]")}, IO.File.ReadAllLines(StateFile("job06")))
+            Assert.Equal({StateLine("GC100B", "48.6", "9.3", "0", ""), StateLine("GC100G", "49.1", "9.8", "1", "aus Datei"), StateLine("GC100A", "48.5", "9.25", "1", "Final am Baum [baum]")}, IO.File.ReadAllLines(StateFile("unchanged")))
         End Using
         Using app As New App(App.SignedIn(), "Settings\UseLastFile=0")
             app.Load(file)
@@ -126,14 +126,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job07_ExportWritesTheWaypointsAndRemovesEarlierOnes()
-        Dim earlier As String = Path.Combine(Server.Work, "job07_Solved_01-Jan-20.gpx")
+    Public Sub ExportWritesTheWaypointsAndRemovesEarlierOnes()
+        Dim earlier As String = Path.Combine(Server.Work, "export_Solved_01-Jan-20.gpx")
         IO.File.WriteAllText(earlier, "")
         Using app As New App(App.SignedIn())
             app.Click(app.Form.Button2)
             app.Answer(Res.Message1037)
-            app.Load(Gpx.Write("job07", Caches))
-            Dim text As String = app.Export(Path.Combine(Server.Work, "job07_Solved_heute.gpx"))
+            app.Load(Gpx.Write("export", Caches))
+            Dim text As String = app.Export(Path.Combine(Server.Work, "export_Solved_heute.gpx"))
             Assert.False(IO.File.Exists(earlier))
             Assert.Contains("<wpt lat=""48.5"" lon=""9.25"">", text)
             Assert.Contains("<name>Baumrätsel</name>", text)
@@ -143,24 +143,24 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job08_CacheTypeTogglesChooseTheQueriedCaches()
+    Public Sub CacheTypeTogglesChooseTheQueriedCaches()
         Using app As New App(App.SignedIn())
             app.Run(Sub() app.Form.ProcessMultiCachesToolStripMenuItem.PerformClick())
             app.Run(Sub() app.Form.ProcessMysteryCachesToolStripMenuItem.PerformClick())
             Assert.Equal("1", GetSetting("MysterTracker", "Settings", "ProcessMulti"))
             Assert.Equal("0", GetSetting("MysterTracker", "Settings", "ProcessMystery"))
-            app.Load(Gpx.Write("job08", Caches))
+            app.Load(Gpx.Write("types", Caches))
             Assert.Equal({"GC100C"}, app.Ids())
         End Using
     End Sub
 
     <Fact>
-    Public Sub Job09_SymbolColourAndOwnSymbol()
+    Public Sub SymbolColourAndOwnSymbol()
         Using app As New App(App.SignedIn())
-            app.Load(Gpx.Write("job09", Caches))
+            app.Load(Gpx.Write("colour", Caches))
             app.Run(Sub() app.Form.BlauToolStripMenuItem.PerformClick())
             Assert.Equal("2", GetSetting("MysterTracker", "Settings", "SymbolColor"))
-            Assert.Contains("<sym>Navaid, Blue</sym>", app.Export(Path.Combine(Server.Work, "job09_Solved_a.gpx")))
+            Assert.Contains("<sym>Navaid, Blue</sym>", app.Export(Path.Combine(Server.Work, "colour_Solved_a.gpx")))
             app.Click(app.Form.EigenesSymbolToolStripMenuItem)
             Dim dialog As OwnSymbolForm = app.Dialog(Of OwnSymbolForm)()
             dialog.Invoke(Sub()
@@ -170,12 +170,12 @@ Public Class JobTests
             App.Wait(Function() app.Form.EigenesSymbolToolStripMenuItem.Checked)
             Assert.Equal("Eigenes: ""Flagge""", app.Form.EigenesSymbolToolStripMenuItem.Text)
             Assert.Equal("Flagge", GetSetting("MysterTracker", "Settings", "SymName"))
-            Assert.Contains("<sym>Flagge</sym>", app.Export(Path.Combine(Server.Work, "job09_Solved_b.gpx")))
+            Assert.Contains("<sym>Flagge</sym>", app.Export(Path.Combine(Server.Work, "colour_Solved_b.gpx")))
         End Using
     End Sub
 
     <Fact>
-    Public Sub Job10_KeywordGivesItsColour()
+    Public Sub KeywordGivesItsColour()
         Using app As New App(App.SignedIn())
             app.Click(app.Form.ToolStripMenuItem4)
             Dim dialog As KeywordForm = app.Dialog(Of KeywordForm)()
@@ -186,15 +186,15 @@ Public Class JobTests
                               dialog.OK_Button.PerformClick()
                           End Sub)
             App.Wait(Function() GetSetting("MysterTracker", "Keywords", "3") = "BAUM")
-            app.Load(Gpx.Write("job10", Caches))
-            Assert.Contains("<sym>Navaid, Green</sym>", app.Export(Path.Combine(Server.Work, "job10_Solved_a.gpx")))
+            app.Load(Gpx.Write("keyword", Caches))
+            Assert.Contains("<sym>Navaid, Green</sym>", app.Export(Path.Combine(Server.Work, "keyword_Solved_a.gpx")))
         End Using
     End Sub
 
     <Fact>
-    Public Sub Job11_ContextMenuSetsTheSymbolOfACache()
+    Public Sub ContextMenuSetsTheSymbolOfACache()
         Using app As New App(App.SignedIn(), "Keywords\3=BAUM")
-            app.Load(Gpx.Write("job11", Caches))
+            app.Load(Gpx.Write("contextmenu", Caches))
             ' A right click on the symbol cell opens the menu; a click on its second item chooses black.
             Dim cell As Point = app.Run(Function() app.Form.DataGridView1.PointToScreen(app.Form.DataGridView1.GetCellDisplayRectangle(2, 0, False).Location + New Size(10, 5)))
             App.Xdotool(Environment.GetEnvironmentVariable("DISPLAY"), "mousemove " & cell.X & " " & cell.Y & " click 3")
@@ -204,12 +204,12 @@ Public Class JobTests
             App.Xdotool(Environment.GetEnvironmentVariable("DISPLAY"), "mousemove " & item.X & " " & item.Y & " click 1")
             App.Wait(Function() GetSetting("MysterTracker", "CacheSymbols", "GC100A") <> "" AndAlso Not menu.Visible)
             Assert.Equal("1", GetSetting("MysterTracker", "CacheSymbols", "GC100A"))
-            Assert.Contains("<sym>Navaid, Black</sym>", app.Export(Path.Combine(Server.Work, "job11_Solved_a.gpx")))
+            Assert.Contains("<sym>Navaid, Black</sym>", app.Export(Path.Combine(Server.Work, "contextmenu_Solved_a.gpx")))
         End Using
     End Sub
 
     <Fact>
-    Public Sub Job12_LoginModeAlwaysAsks()
+    Public Sub LoginModeAlwaysAsks()
         Using app As New App(App.SignedIn())
             Dim earlier As String = GetSetting("MysterTracker", "Settings", "LastCookie")
             app.Click(app.Form.LoginToolStripMenuItem2)
@@ -218,7 +218,7 @@ Public Class JobTests
             Assert.True(app.Form.LoginToolStripMenuItem2.Checked And Not app.Form.LoginToolStripMenuItem1.Checked)
             Dim before = app.Worker()
             app.Click(app.Form.LoadGPXFileToolStripMenuItem)
-            app.ChooseFile(Gpx.Write("job12", Caches))
+            app.ChooseFile(Gpx.Write("alwaysask", Caches))
             app.SignIn("geheim")
             app.WaitDone(before)
             Assert.NotEqual(earlier, GetSetting("MysterTracker", "Settings", "LastCookie"))
@@ -227,7 +227,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job13_VersionShowsTheAccount()
+    Public Sub VersionShowsTheAccount()
         Using app As New App(App.SignedIn())
             app.Click(app.Form.VersionToolStripMenuItem)
             Assert.Matches("tester\s+Remaining Requests: \d+", app.Answer("Remaining Requests"))
@@ -235,7 +235,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job14_UpdateCheckOffersTheNewerVersion()
+    Public Sub UpdateCheckOffersTheNewerVersion()
         Using app As New App()
             app.Click(app.Form.AufToolStripMenuItem)
             app.Answer(rpl(Res.Message1006, "9.0.0.0", "", "", "", ""), DialogResult.Yes)
@@ -244,9 +244,9 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job15_BrowserOpensTheCachePageDocumentationAndSymbolLink()
+    Public Sub BrowserOpensTheCachePageDocumentationAndSymbolLink()
         Using app As New App(App.SignedIn())
-            app.Load(Gpx.Write("job15", Caches))
+            app.Load(Gpx.Write("browser", Caches))
             app.Run(Sub() GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app.Form.DataGridView1, {New MouseEventArgs(MouseButtons.Left, 2, 20, 30, 0)}))
             app.Run(Sub() app.Form.OnlineDokumentationToolStripMenuItem.PerformClick())
             app.Click(app.Form.EigenesSymbolToolStripMenuItem)
@@ -262,7 +262,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job16_CancelRefusedCloseAndExitWhileProcessing()
+    Public Sub CancelRefusedCloseAndExitWhileProcessing()
         Using app As New App(App.SignedIn()), busy As New Net.Sockets.TcpClient("127.0.0.1", 18642)
             ' A sign-in whose body is still missing holds the stand-in, so the worker waits for its reply.
             Dim stream As Stream = busy.GetStream()
@@ -270,7 +270,7 @@ Public Class JobTests
             stream.Write(head, 0, head.Length)
             Dim before = app.Worker()
             app.Click(app.Form.LoadGPXFileToolStripMenuItem)
-            app.ChooseFile(Gpx.Write("job16", Caches))
+            app.ChooseFile(Gpx.Write("cancel", Caches))
             App.Wait(Function() app.Worker() IsNot before AndAlso app.Worker().IsAlive)
             Threading.Thread.Sleep(1000)
             app.Form.BeginInvoke(Sub() app.Form.ToolStripStatusLabel4.PerformClick())
