@@ -6,7 +6,7 @@ Module ZIP
         'Returns list of files extracted for processing
         Dim rv As New Collection
 
-        Dim file As ZipEntry
+        Dim entry As ZipEntry
         Dim stream As ZipInputStream
         Dim ostream As FileStream
         Dim size As Integer
@@ -14,25 +14,25 @@ Module ZIP
 
         Try
             stream = New ZipInputStream(New FileStream(zipfilename, FileMode.Open, FileAccess.Read))
-            file = stream.GetNextEntry
+            entry = stream.GetNextEntry
 
             'Make sure that there is a folder used to hold the unzipped file(s)
             Directory.CreateDirectory(extractDir)
 
-            While Not file Is Nothing
+            While Not entry Is Nothing
 
-                If file.IsDirectory Then
+                If entry.IsDirectory Then
                     ' Entries whose resolved path lands outside extractDir, such as names
                     ' containing "..", are skipped entirely.
-                    If IsInsideFolder(extractDir, extractDir & "\" & file.Name) Then
-                        Directory.CreateDirectory(extractDir & "\" & file.Name)
+                    If IsInsideFolder(extractDir, extractDir & "\" & entry.Name) Then
+                        Directory.CreateDirectory(extractDir & "\" & entry.Name)
                     End If
-                ElseIf IsInsideFolder(extractDir, extractDir & "\" & file.Name) Then
-                    If Not Directory.Exists(extractDir & "\" & Path.GetDirectoryName(file.Name)) Then
-                        Directory.CreateDirectory(extractDir & "\" & Path.GetDirectoryName(file.Name))
+                ElseIf IsInsideFolder(extractDir, extractDir & "\" & entry.Name) Then
+                    If Not Directory.Exists(extractDir & "\" & Path.GetDirectoryName(entry.Name)) Then
+                        Directory.CreateDirectory(extractDir & "\" & Path.GetDirectoryName(entry.Name))
                     End If
                     'Do the actual file extraction
-                    ostream = New FileStream(extractDir & "\" & file.Name, FileMode.Create, FileAccess.Write)
+                    ostream = New FileStream(extractDir & "\" & entry.Name, FileMode.Create, FileAccess.Write)
                     ' Read returns 0 at the end of the current entry, so each file is copied in
                     ' chunks of up to 4096 bytes.
                     size = stream.Read(data, 0, 4096)
@@ -43,15 +43,15 @@ Module ZIP
 
                     ostream.Close()
                     ' Named only once written whole, so a broken archive names no part-written file.
-                    rv.Add(file.Name, Nothing, Nothing, Nothing)
+                    rv.Add(entry.Name, Nothing, Nothing, Nothing)
                 End If
 
                 ' A failure moving to the next entry ends the loop, keeping the files already
                 ' extracted.
                 Try
-                    file = stream.GetNextEntry
+                    entry = stream.GetNextEntry
                 Catch ex As Exception
-                    file = Nothing
+                    entry = Nothing
                 End Try
             End While
         Catch ex As Exception
